@@ -78,13 +78,16 @@ Public Class Form1
                     ' Count the number of matches
                     Dim totalMatches As Integer = 0
                     For Each keyword As String In searchWords
-                        ' \b needs a word character on one side, so a keyword ending in a symbol,
-                        ' such as "c#", matches only when a letter, digit or underscore follows
-                        ' it.
-                        Dim keywordRegex As New Regex("\b" & Regex.Escape(keyword) & "\b", RegexOptions.IgnoreCase)
+                        ' A keyword matches where no letter, digit or underscore stands right before
+                        ' or after it, so one that ends in a symbol, such as "c#", is found too.
+                        Dim keywordRegex As New Regex("(?<!\w)" & Regex.Escape(keyword) & "(?!\w)", RegexOptions.IgnoreCase)
                         Dim matches As MatchCollection = keywordRegex.Matches(content)
-                        ' Counts are summed across keywords, so a file is listed if any single
-                        ' keyword occurs.
+                        ' Counts are summed across keywords. With All Words, a keyword that does not
+                        ' occur leaves the file out; otherwise any single keyword lists it.
+                        If rbAllWords.Checked AndAlso matches.Count = 0 Then
+                            totalMatches = 0
+                            Exit For
+                        End If
                         totalMatches += matches.Count
                     Next
 
@@ -102,8 +105,12 @@ Public Class Form1
                     Dim content As String = File.ReadAllText(fileItem.FullName)
                     Dim totalMatches As Integer = 0
                     For Each keyword As String In searchWords
-                        Dim keywordRegex As New Regex("\b" & Regex.Escape(keyword) & "\b", RegexOptions.IgnoreCase)
+                        Dim keywordRegex As New Regex("(?<!\w)" & Regex.Escape(keyword) & "(?!\w)", RegexOptions.IgnoreCase)
                         Dim matches As MatchCollection = keywordRegex.Matches(content)
+                        If rbAllWords.Checked AndAlso matches.Count = 0 Then
+                            totalMatches = 0
+                            Exit For
+                        End If
                         totalMatches += matches.Count
                     Next
 

@@ -86,6 +86,21 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub AllWordsListsOnlyFilesWithEveryKeyword()
+        Dim both = Write("both.txt", "Apple banana apple")
+        Write("one.txt", "banana")
+        Dim page = Write("page.html", "<title>Both</title>apple banana")
+        Write("half.html", "<title>Half</title>banana")
+        Assert.Equal({$" - {both} (Matches: 3)", $"Both - {page} (Matches: 2)"}, Search("apple banana", form.rbAllWords))
+    End Sub
+
+    <Fact>
+    Public Sub KeywordsEndingInASymbolMatchOutsideLongerWords()
+        Dim text = Write("a.txt", "I write c# daily" & vbLf & "and C#" & vbLf & "not abc# nor c#d")
+        Assert.Equal({$" - {text} (Matches: 2)"}, Search("c#"))
+    End Sub
+
+    <Fact>
     Public Sub PhraseIsOneKeyword()
         Dim phrase = Write("phrase.txt", "an apple banana split")
         Write("apart.txt", "banana apple")
