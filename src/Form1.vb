@@ -39,7 +39,7 @@ Public Class Form1
         If rbPhrase.Checked Then
             searchWords = {searchText}
         Else
-            searchWords = searchText.Split(" "c)
+            searchWords = searchText.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
         End If
 
         SearchFiles(New DirectoryInfo(searchFolderPath))
@@ -60,13 +60,12 @@ Public Class Form1
                 Application.DoEvents()
                 If isCancel Then
                     lblStatus.Text = "Cancelled!"
-                    ' Exit Sub leaves only this folder. Callers keep looping over their remaining
-                    ' subfolders, and each of those stops at its first file because isCancel stays
-                    ' set.
+                    ' Exit Sub leaves only this folder. isCancel stays set, so each caller stops
+                    ' before its next subfolder.
                     Exit Sub
                 End If
                 'search inside the html file
-                If fileItem.Extension.Equals(".htm") OrElse fileItem.Extension.Equals(".html") OrElse fileItem.Extension.Equals(".asp") OrElse fileItem.Extension.Equals(".shtml") Then
+                If fileItem.Extension.Equals(".htm", StringComparison.OrdinalIgnoreCase) OrElse fileItem.Extension.Equals(".html", StringComparison.OrdinalIgnoreCase) OrElse fileItem.Extension.Equals(".asp", StringComparison.OrdinalIgnoreCase) OrElse fileItem.Extension.Equals(".shtml", StringComparison.OrdinalIgnoreCase) Then
                     Dim content As String = File.ReadAllText(fileItem.FullName)
                     Dim title As String = GetMetaTag(content, "<title>", "</title>")
                     Dim description As String = GetMetaTag(content, "<meta name=""description"" content=""", """>")
@@ -129,6 +128,7 @@ Public Class Form1
 
             ' Search files in the subfolders
             For Each subFolder As DirectoryInfo In folder.GetDirectories()
+                If isCancel Then Exit For
                 SearchFiles(subFolder)
             Next
         Catch ex As Exception

@@ -79,9 +79,10 @@ Public Class Form1Tests
     Public Sub AnyWordsListsFilesWithAnyKeywordAndSumsTheirCounts()
         Dim both = Write("both.txt", "Apple banana apple")
         Dim one = Write("one.txt", "banana")
-        Write("none.txt", "cherry")
+        Write("none.txt", "cherry.")
         Assert.Equal({$" - {both} (Matches: 3)", $" - {one} (Matches: 1)"}, Search("apple banana", form.rbAnyWords))
         Assert.Equal("Searched 2 files.", form.lblStatus.Text)
+        Assert.Equal({$" - {both} (Matches: 3)", $" - {one} (Matches: 1)"}, Search("apple  banana"))
         Assert.Equal({"No results found."}, Search("durian"))
     End Sub
 
