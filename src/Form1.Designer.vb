@@ -32,7 +32,7 @@ Partial Class Form1
         Me.lblStatus = New System.Windows.Forms.Label()
         Me.FolderBrowserDialog1 = New System.Windows.Forms.FolderBrowserDialog()
         Me.btnSelectFolder = New System.Windows.Forms.Button()
-        Me.TextBox1 = New System.Windows.Forms.TextBox()
+        Me.txtFolderPath = New System.Windows.Forms.TextBox()
         Me.SuspendLayout()
         '
         'txtSearch
@@ -117,19 +117,19 @@ Partial Class Form1
         Me.btnSelectFolder.Text = "Select Folder"
         Me.btnSelectFolder.UseVisualStyleBackColor = True
         '
-        'TextBox1
+        'txtFolderPath
         '
-        Me.TextBox1.Location = New System.Drawing.Point(145, 11)
-        Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(731, 27)
-        Me.TextBox1.TabIndex = 8
+        Me.txtFolderPath.Location = New System.Drawing.Point(145, 11)
+        Me.txtFolderPath.Name = "txtFolderPath"
+        Me.txtFolderPath.Size = New System.Drawing.Size(731, 27)
+        Me.txtFolderPath.TabIndex = 8
         '
         'Form1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(9.0!, 20.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(891, 657)
-        Me.Controls.Add(Me.TextBox1)
+        Me.Controls.Add(Me.txtFolderPath)
         Me.Controls.Add(Me.btnSelectFolder)
         Me.Controls.Add(Me.lblStatus)
         Me.Controls.Add(Me.lstResults)
@@ -158,5 +158,5 @@ Partial Class Form1
     Friend WithEvents lblStatus As Label
     Friend WithEvents FolderBrowserDialog1 As FolderBrowserDialog
     Friend WithEvents btnSelectFolder As Button
-    Friend WithEvents TextBox1 As TextBox
+    Friend WithEvents txtFolderPath As TextBox
 End Class

@@ -13,7 +13,7 @@ Public Class Form1
             folderDialog.RootFolder = Environment.SpecialFolder.MyComputer
             If folderDialog.ShowDialog() = DialogResult.OK Then
                 searchFolderPath = folderDialog.SelectedPath
-                TextBox1.Text = searchFolderPath
+                txtFolderPath.Text = searchFolderPath
             End If
         End Using
     End Sub

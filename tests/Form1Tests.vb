@@ -32,7 +32,7 @@ Public Class Form1Tests
     ' What btnSelectFolder_Click sets when the dialog returns a folder; the dialog itself cannot run here.
     Private Sub SelectFolder(path As String)
         GetType(Form1).GetField("searchFolderPath", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(form, path)
-        form.TextBox1.Text = path
+        form.txtFolderPath.Text = path
     End Sub
 
     Private Function Write(name As String, content As String) As String
