@@ -25,7 +25,6 @@ Public Class Form1
         lstResults.Items.Clear()
         lblStatus.Text = ""
         searchResults.Clear()
-        isCancel = False
         Dim searchText As String = txtSearch.Text.Trim()
 
         ' Check if the search text is empty
@@ -52,8 +51,7 @@ Public Class Form1
         ' One unreadable file or folder ends the scan of this folder and its subfolders and shows
         ' a message box. The parent folder's scan carries on.
         Try
-            Dim files = folder.GetFiles()
-            For Each fileItem As FileInfo In files
+            For Each fileItem As FileInfo In folder.GetFiles()
                 ' DoEvents lets the form process the Escape key while the search runs
                 ' synchronously on the UI thread. Without it, isCancel could never be set
                 ' mid-search.
